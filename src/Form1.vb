@@ -153,10 +153,10 @@ Public Class Form1
             Next
         End If
     End Sub
-    Function find(ByRef row As Integer, ByRef col As Integer)
-        For row = 0 To 8
-            For col = 0 To 8
-                If grid(row, col) = "" Then
+    Function find(ByRef col As Integer, ByRef row As Integer)
+        For col = 0 To 8
+            For row = 0 To 8
+                If grid(col, row) = "" Then
                     Return True
                 End If
             Next
